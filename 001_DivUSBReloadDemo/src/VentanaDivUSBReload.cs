@@ -311,9 +311,9 @@ namespace DivUSBReloadDemo
                     textBoxGain.Text = "55";                        textBoxGain.Enabled = false;              
                     textBoxOffset.Text = "128";                     textBoxOffset.Enabled = false;            
                     textBoxPixelClock.Text = "1650";                textBoxPixelClock.Enabled = false;        
-                    textBoxDeStart.Text = "220";                    textBoxDeStart.Enabled = false;           
+                    textBoxDeStart.Text = "218";                    textBoxDeStart.Enabled = false;           
                     textBoxDeWidth.Text = "1279";                   textBoxDeWidth.Enabled = false;           
-                    textBoxLineStart.Text = "25";                   textBoxLineStart.Enabled = false;         
+                    textBoxLineStart.Text = "23";                   textBoxLineStart.Enabled = false;         
                     textBoxLineWidth.Text = "719";                  textBoxLineWidth.Enabled = false;         
                     textBoxAfeBw.Text = "15";                       textBoxAfeBw.Enabled = false;               
                     // Progressive profiles only disable the checkbox. The Checked state and the
