@@ -119,7 +119,11 @@ namespace LibreriaDivUSBReload
         public void MostrarImagenDivUSBReload(int tipo, int grabar, int width, int height, int panel_width, int panel_height)
         {
             if (ultima_imagen == null || ultima_imagen.Width != width || ultima_imagen.Height != height)
+            {
+                if (ultima_imagen != null)
+                    ultima_imagen.Dispose();
                 ultima_imagen = new Bitmap(width, height);
+            }
 
             using (Graphics g = Graphics.FromImage(ultima_imagen))
             {
