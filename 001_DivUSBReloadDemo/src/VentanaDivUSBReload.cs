@@ -581,7 +581,7 @@ namespace DivUSBReloadDemo
             try 
             {
                 uint dewidth = UInt16.Parse(textBoxDeWidth.Text);
-                if (dewidth > 1 && dewidth <= 2500)
+                if (dewidth > 0 && dewidth <= 2500)
                 {
                     div_usb.SetDeWidth(dewidth);
                     if (div_usb.SetISL() < 0)            // Guardar las configuraciones en el scaler ISL51002.
@@ -816,6 +816,7 @@ namespace DivUSBReloadDemo
                 nombre_archivo = ConvertirStringASbytePtr(save_file.FileName);
 
                 div_usb.GuardarUltimaImagenDivUSBReload(nombre_archivo);
+                System.Runtime.InteropServices.Marshal.FreeHGlobal((IntPtr)nombre_archivo);
             }
             catch(Exception ex)
             {
@@ -856,7 +857,9 @@ namespace DivUSBReloadDemo
                         
                     // Here success is a positive result, unlike InicializarDivUSBReload, where a
                     // negative result means failure.
-                    if (div_usb.InicializarVideoWriter(nombre_archivo, fps) > 0)
+                    int resultado = div_usb.InicializarVideoWriter(nombre_archivo, fps);
+                    System.Runtime.InteropServices.Marshal.FreeHGlobal((IntPtr)nombre_archivo);
+                    if (resultado > 0)
                     {
                         grabar_video = 1;
                         buttonGrabarVideo.Text = "&Parar";
