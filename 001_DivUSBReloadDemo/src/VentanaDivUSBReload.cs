@@ -232,7 +232,7 @@ namespace DivUSBReloadDemo
                     textBoxLineStart.Text = "19";                    textBoxLineStart.Enabled = false;
                     textBoxLineWidth.Text = "287";                   textBoxLineWidth.Enabled = false;
                     textBoxAfeBw.Text = "14";                        textBoxAfeBw.Enabled = false;
-                    checkBoxInvertirCampo.Enabled = false;           checkBoxInvertirCampo.Checked = false; div_usb.SetCampoImpar(Convert.ToByte(0));
+                    checkBoxInvertirCampo.Enabled = false;           checkBoxInvertirCampo.Checked = false; div_usb.SetCampoImpar(0);
                     break;
                     
                 // Modo RS170
@@ -261,7 +261,7 @@ namespace DivUSBReloadDemo
                     textBoxAfeBw.Text = "14";                       textBoxAfeBw.Enabled = false;
                     // RS170 is the only fixed profile that turns field inversion on. CCIR and
                     // HR1249E send 0.
-                    checkBoxInvertirCampo.Enabled = false;          checkBoxInvertirCampo.Checked = true; div_usb.SetCampoImpar(Convert.ToByte(1));
+                    checkBoxInvertirCampo.Enabled = false;          checkBoxInvertirCampo.Checked = true; div_usb.SetCampoImpar(1);
                     break;
 
                 // Modo HR1249.
@@ -288,7 +288,7 @@ namespace DivUSBReloadDemo
                     textBoxLineStart.Text = "75";                   textBoxLineStart.Enabled = false;
                     textBoxLineWidth.Text = "511";                  textBoxLineWidth.Enabled = false;
                     textBoxAfeBw.Text = "14";                       textBoxAfeBw.Enabled = false;
-                    checkBoxInvertirCampo.Enabled = false;          checkBoxInvertirCampo.Checked = false; div_usb.SetCampoImpar(Convert.ToByte(0));
+                    checkBoxInvertirCampo.Enabled = false;          checkBoxInvertirCampo.Checked = false; div_usb.SetCampoImpar(0);
                     break;
 
                 // Resolución 1280x720(Progresivo).
@@ -456,7 +456,7 @@ namespace DivUSBReloadDemo
                 {
                     // The 0–255 range keeps the shifted value within 16 bits, so 255 << 8 = 65280
                     // at most.
-                    div_usb.SetGreenGainReg((uint)gain << 8);
+                    div_usb.SetGreenGainReg(gain << 8);
                     if (div_usb.SetISL() < 0)            // Guardar las configuraciones en el scaler ISL51002.
                         MessageBox.Show("Error al configruar la capturadora.", "Error de configuracion.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1);
                 }
@@ -489,7 +489,7 @@ namespace DivUSBReloadDemo
                 uint offset = UInt16.Parse(textBoxOffset.Text);
                 if (offset >= 0 && offset <= 255)
                 {
-                    div_usb.SetGreenOffset((uint)offset << 8);
+                    div_usb.SetGreenOffset(offset << 8);
                     if (div_usb.SetISL() < 0)            // Guardar las configuraciones en el scaler ISL51002.
                         MessageBox.Show("Error al configruar la capturadora.", "Error de configuracion.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1);
                 }
@@ -789,10 +789,9 @@ namespace DivUSBReloadDemo
             int dato_length = dato.Length;                                  // Largo del dato a convertir.
             // One extra byte holds the terminating zero.
             dato_sbyte_ptr = (sbyte*)System.Runtime.InteropServices.Marshal.AllocHGlobal(dato_length + 1);
-            char[] dato_char_ptr = dato.ToCharArray();                      // Array de caracteres del dato a convertir.
 
             for (int i = 0; i < dato_length; i++)
-                dato_sbyte_ptr[i] = (sbyte)dato_char_ptr[i];
+                dato_sbyte_ptr[i] = (sbyte)dato[i];
             dato_sbyte_ptr[dato_length] = 0;                                // Agregar terminador nulo al string.
 
             return (dato_sbyte_ptr);
