@@ -135,7 +135,7 @@ namespace DivUSBReloadDemo
             this.checkBoxInvertirCampo.TabIndex = 20;
             this.checkBoxInvertirCampo.Text = "&Invertir Campo";
             this.checkBoxInvertirCampo.UseVisualStyleBackColor = true;
-            this.checkBoxInvertirCampo.Click += new System.EventHandler(this.checkBoxCampoImpar_Click);
+            this.checkBoxInvertirCampo.Click += new System.EventHandler(this.checkBoxInvertirCampo_Click);
             // 
             // label11
             // 
@@ -532,8 +532,8 @@ namespace DivUSBReloadDemo
             this.Name = "VentanaDivUSBReload";
             this.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen;
             this.Text = "DivUSBReload Demo";
-            this.FormClosed += new System.Windows.Forms.FormClosedEventHandler(this.Form1_FormClosed);
-            this.Shown += new System.EventHandler(this.Form1_Shown);
+            this.FormClosed += new System.Windows.Forms.FormClosedEventHandler(this.VentanaDivUSBReload_FormClosed);
+            this.Shown += new System.EventHandler(this.VentanaDivUSBReload_Shown);
             this.groupBox1.ResumeLayout(false);
             this.groupBox1.PerformLayout();
             this.groupBox2.ResumeLayout(false);

@@ -68,7 +68,7 @@ namespace DivUSBReloadDemo
         }
 
         // Se activa cuando se termino de mostrar la ventana.
-        private void Form1_Shown(object sender, EventArgs e)
+        private void VentanaDivUSBReload_Shown(object sender, EventArgs e)
         {
             InicializarDivUSB();
         }
@@ -127,7 +127,7 @@ namespace DivUSBReloadDemo
         }
 
         // Cuando se cierra el formulario.
-        private void Form1_FormClosed(object sender, FormClosedEventArgs e)
+        private void VentanaDivUSBReload_FormClosed(object sender, FormClosedEventArgs e)
         {
             // The timer stops first, so no tick calls into the library after CerrarDivUSBReload.
             timer_toma_imagen.Stop();
@@ -703,7 +703,7 @@ namespace DivUSBReloadDemo
         }
 
         // Al editar CampoImpar.
-        private void checkBoxCampoImpar_Click(object sender, EventArgs e)
+        private void checkBoxInvertirCampo_Click(object sender, EventArgs e)
         {
             // AutoCheck is off in the designer, so a click does not toggle the box by itself. This
             // handler flips it and sends the matching value, keeping box and device in step.

@@ -63,7 +63,7 @@ Public Class VentanaDivUSBReload
         End If
     End Sub
 
-    Private Sub Form1_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub VentanaDivUSBReload_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         InicializarDivUSB()
     End Sub
 
