@@ -117,7 +117,7 @@ Public Class VentanaDivUSBReload
                 If My.Computer.FileSystem.FileExists(file_name) Then
                     My.Computer.FileSystem.DeleteFile(file_name)
                 End If
-                My.Computer.FileSystem.MoveFile(path & "\\Imagen_temp.bmp", file_name)
+                My.Computer.FileSystem.MoveFile(path & "\Imagen_temp.bmp", file_name)
             Catch ex As Exception
                 MessageBox.Show("Se produjo un error al guardar la imagen.", "Error al guardar imagen.", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
             End Try
@@ -159,7 +159,7 @@ Public Class VentanaDivUSBReload
                     If My.Computer.FileSystem.FileExists(file_name) Then
                         My.Computer.FileSystem.DeleteFile(file_name)
                     End If
-                    My.Computer.FileSystem.MoveFile(path & "\\Video_temp.avi", file_name)
+                    My.Computer.FileSystem.MoveFile(path & "\Video_temp.avi", file_name)
                 Catch ex As Exception
                     MessageBox.Show("Se produjo un error al grabar el video.", "Error al grabar.", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                 End Try
